@@ -9,7 +9,7 @@ Namespace Syncfusion.Windows.Forms.Chart
         Public ReadOnly PrimaryXAxis As New ChartAxis
 
         Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
-            Dim pane = GraphPane, a = PrimaryXAxis, isDate = a.ValueType = ChartValueType.DateTime
+            Dim pane = GraphPane, a = PrimaryXAxis, isDate = a.ValueType = ChartValueType.DateTime, colors As New ColorSymbolRotator
             pane.CurveList.Clear()
             pane.GraphObjList.Clear()
             For Each s In Series
@@ -29,10 +29,10 @@ Namespace Syncfusion.Windows.Forms.Chart
                         pane.GraphObjList.Add(t)
                     End If
                 Next
-                pane.AddCurve(s.Name, points, ColorSymbolRotator.StaticNextColor, SymbolType.None).Line.Width = s.Style.Border.Width
+                pane.AddCurve(s.Name, points, colors.NextColor, SymbolType.None).Line.Width = s.Style.Border.Width
             Next
-            Dim scale = pane.XAxis.Scale
             pane.XAxis.Type = If(isDate, AxisType.Date, AxisType.Linear)
+            Dim scale = pane.XAxis.Scale
             If a.RangeType = ChartAxisRangeType.Set Then
                 scale.Min = XDate.DateTimeToXLDate(a.DateTimeRange.Start)
                 scale.Max = XDate.DateTimeToXLDate(a.DateTimeRange.End)
