@@ -23,7 +23,8 @@ Module Server
                 Dim m As New MemoryStream, h As Byte()
                 Do
                     h = reader.ReadBytes(8)
-                    m.Write(reader.ReadBytes(h(2) * 256 + h(3) - 8), 0, h(2) * 256 + h(3) - 8)
+                    Dim body = reader.ReadBytes(h(2) * 256 + h(3) - 8)
+                    m.Write(body, 0, body.Length)
                 Loop Until (h(1) And 1) = 1
                 Dim data = m.ToArray(), w As New BinaryWriter(New MemoryStream, Encoding.Unicode)
                 Select Case h(0)
@@ -35,8 +36,9 @@ Module Server
                         w.Write(New Byte() {16, 0, 0, 0})
                         Done(w, 0, 0, 0)
                     Case 1
+                        Dim headers = BitConverter.ToInt32(data, 0)
                         SyncLock db
-                            Run(w, Encoding.Unicode.GetString(data, BitConverter.ToInt32(data, 0), data.Length - BitConverter.ToInt32(data, 0)))
+                            Run(w, Encoding.Unicode.GetString(data, headers, data.Length - headers))
                         End SyncLock
                 End Select
                 Dim answer = CType(w.BaseStream, MemoryStream).ToArray()
