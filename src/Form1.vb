@@ -25,8 +25,12 @@ Public Class Form1
         Dim adapter2 As New SqlDataAdapter(cmd2.CommandText, conn)
         Dim table As New DataTable("ChartSeries")
         Dim table2 As New DataTable("ChartSeries")
-        adapter.Fill(table)
-        adapter2.Fill(table2)
+        Try
+            adapter.Fill(table)
+            adapter2.Fill(table2)
+        Finally
+            conn.Close()
+        End Try
         Dim model As New Syncfusion.Windows.Forms.Chart.ChartDataBindModel(table)
         ' YNames and XName must match the table's column names; the query returns every column, so
         ' renaming one breaks the binding.

@@ -15,4 +15,11 @@ Public Class ChartTest
         Assert.Equal(points.SelectMany(Function(l) l.Select(Function(p) p.Y.ToString())), pane.GraphObjList.Cast(Of TextObj).Select(Function(t) t.Text))
     End Sub
 
+    <Fact>
+    Public Sub Form1HandsItsConnectionBackToThePool()
+        Call New Form1().Show()
+        SqlConnection.ClearAllPools()
+        Assert.Empty(IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpConnections().Where(Function(c) c.RemoteEndPoint.Port = 1433 AndAlso c.State = TcpState.Established))
+    End Sub
+
 End Class
