@@ -91,8 +91,6 @@ Public Class Form1
     End Sub
 
     Private Sub series_PrepareStyle(sender As Object, args As ChartPrepareStyleInfoEventArgs)
-        Dim series As ChartSeries = TryCast(sender, ChartSeries)
-
         args.Style.DisplayText = True
         ' This per-point setting replaces the UpLeft orientation set on each series.
         args.Style.TextOrientation = ChartTextOrientation.Smart
