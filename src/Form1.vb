@@ -21,8 +21,8 @@ Public Class Form1
         Dim cmd As New SqlCommand("SELECT * FROM [SampleTable] WHERE location = '1' ", conn)
         Dim cmd2 As New SqlCommand("SELECT * FROM [SampleTable] WHERE location = '2' ", conn)
         conn.Open()
-        Dim adapter As New SqlDataAdapter(cmd.CommandText, conn)
-        Dim adapter2 As New SqlDataAdapter(cmd2.CommandText, conn)
+        Dim adapter As New SqlDataAdapter(cmd)
+        Dim adapter2 As New SqlDataAdapter(cmd2)
         Dim table As New DataTable("ChartSeries")
         Dim table2 As New DataTable("ChartSeries")
         Try
